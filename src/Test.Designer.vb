@@ -25,6 +25,7 @@ Partial Class Test
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Test))
         Me.grd = New FlexCell.Grid()
         Me.Button1 = New System.Windows.Forms.Button()
+        Me.Button3 = New System.Windows.Forms.Button()
         Me.txtSCC = New System.Windows.Forms.TextBox()
         Me.txtDCC = New System.Windows.Forms.TextBox()
         Me.pb2 = New System.Windows.Forms.ProgressBar()
@@ -54,6 +55,15 @@ Partial Class Test
         Me.Button1.TabIndex = 4
         Me.Button1.Text = "Button1"
         Me.Button1.UseVisualStyleBackColor = True
+        '
+        'Button3
+        '
+        Me.Button3.Location = New System.Drawing.Point(671, 16)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(75, 23)
+        Me.Button3.TabIndex = 7
+        Me.Button3.Text = "Button3"
+        Me.Button3.UseVisualStyleBackColor = True
         '
         'txtSCC
         '
@@ -87,6 +97,7 @@ Partial Class Test
         Me.Controls.Add(Me.pb2)
         Me.Controls.Add(Me.txtDCC)
         Me.Controls.Add(Me.txtSCC)
+        Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.grd)
         Me.ForeColor = System.Drawing.Color.Transparent
@@ -100,6 +111,7 @@ Partial Class Test
     End Sub
     Friend WithEvents grd As FlexCell.Grid
     Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents txtSCC As System.Windows.Forms.TextBox
     Friend WithEvents txtDCC As System.Windows.Forms.TextBox
     Friend WithEvents pb2 As System.Windows.Forms.ProgressBar

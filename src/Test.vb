@@ -16,7 +16,7 @@ Public Class Test
         Dim BILL As String = "http://files.example/downloads/Bill.pdf"
         Dim SaveAS As String = "C:\TSDATA\Temp\Bill.pdf"
     End Sub
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim ftpURL As String = ""
         ftpURL = "ftp://files.example/downloads/Bill.pdf"
         Dim request = DirectCast(Net.WebRequest.Create(ftpURL), Net.FtpWebRequest)
