@@ -63,7 +63,7 @@ Public Class Test
             MsgBox(SBalance & " " & DBalance)
             Application.DoEvents()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub Test_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -67,7 +67,7 @@ Public Class TestFormTests
                 form.Controls("txtDCC").Text = "02"
                 Assert.Equal("14.5 4.25", ClickAndReadMessage(form, "Button1"))
                 form.Controls("txtDCC").Text = "99"
-                Assert.Null(ClickAndReadMessage(form, "Button1"))
+                Assert.NotNull(ClickAndReadMessage(form, "Button1"))
             End Using
         Finally
             server.Kill()
