@@ -17,8 +17,7 @@ Public Class Test
         Dim SaveAS As String = "C:\TSDATA\Temp\Bill.pdf"
     End Sub
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim ftpURL As String = ""
-        ftpURL = "ftp://files.example/downloads/Bill.pdf"
+        Dim ftpURL As String = "ftp://files.example/downloads/Bill.pdf"
         Dim request = DirectCast(Net.WebRequest.Create(ftpURL), Net.FtpWebRequest)
         request.Credentials = New Net.NetworkCredential("<ftp-user>", "<ftp-password>")
         request.Method = Net.WebRequestMethods.Ftp.UploadFile
@@ -37,7 +36,6 @@ Public Class Test
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
             Dim strQuery As String = ""
-            strQuery = ""
             ' The box text is appended to VALNOLIA inside brackets, so 01 gives [VALNOLIA01];
             ' doubling ] keeps the text within the database name.
             strQuery = "SELECT [ItemID],[BatchCode],SUM([PValue]) AS Balance FROM [VALNOLIA" & Me.txtSCC.Text.Replace("]", "]]") & "].[dbo].[tblStockHistory] group by [ItemID],[BatchCode]"
